@@ -94,15 +94,14 @@ Public Class Form1
         Else
             MyMBox("First Time Use: You'll now be asked to select a Kneeboard folder." & vbCrLf & "The folder MUST be called 'kneeboard'", MsgBoxStyle.ApplicationModal, "First usage")
             FolderBrowserDialog1.Description = "Please select your Kneeboard folder"
-            FolderBrowserDialog1.UseDescriptionForTitle = True
             FolderBrowserDialog1.ShowNewFolderButton = False
             ' The result is unused. A cancelled dialog leaves an empty path, which fails the check
             ' below and ends the program.
             If FolderBrowserDialog1.ShowDialog(Me) Then
             End If
-            ' Right(...,10) compares exactly the last ten characters, so the folder itself must be
-            ' named kneeboard, in any letter case.
-            If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) And Microsoft.VisualBasic.Right(LCase(FolderBrowserDialog1.SelectedPath), 10) = "\kneeboard" Then
+            ' Right(...,10) compares exactly the last ten characters, the platform's separator and
+            ' "kneeboard", so the folder itself must be named kneeboard, in any letter case.
+            If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) And Microsoft.VisualBasic.Right(LCase(FolderBrowserDialog1.SelectedPath), 10) = Path.DirectorySeparatorChar & "kneeboard" Then
                 kneeboardFolder = FolderBrowserDialog1.SelectedPath
                 settingFontname = RTB(0).Font.Name
                 settingFontSize = CStr(RTB(0).Font.Size)
@@ -335,7 +334,6 @@ Public Class Form1
     Private Sub MenuKBFolder_Click(sender As Object, e As EventArgs) Handles MenuKBFolder.Click
         MyMBox("If you change Kneeboard Folder, the target folders will be set to default for all Kneeboards and kneebord images will be removed from the old folder(s). You can then select them again for the new Kneeboard folder(s) as required" & vbCrLf & "Program will then terminate", MsgBoxStyle.ApplicationModal, "Warning!")
         FolderBrowserDialog1.Description = "Please select your Kneeboard folder"
-        FolderBrowserDialog1.UseDescriptionForTitle = True
         FolderBrowserDialog1.ShowNewFolderButton = False
         FolderBrowserDialog1.SelectedPath = kneeboardFolder
         If MenuTopmost.Checked Then
