@@ -340,8 +340,9 @@ Public Class Form1
             Me.TopMost = False
         End If
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' Unlike first-time setup, any path containing "\kneeboard" anywhere is accepted here.
-            If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) And InStrRev(LCase(FolderBrowserDialog1.SelectedPath), "\kneeboard") > 0 Then
+            ' Unlike first-time setup, any path containing the separator and "kneeboard" anywhere is
+            ' accepted here.
+            If System.IO.Directory.Exists(FolderBrowserDialog1.SelectedPath) And InStrRev(LCase(FolderBrowserDialog1.SelectedPath), Path.DirectorySeparatorChar & "kneeboard") > 0 Then
                 If kneeboardFolder <> FolderBrowserDialog1.SelectedPath Then
                     ' Images in the old folder are removed and every row is reset to the root,
                     ' because subfolder names belong to the old folder.
@@ -703,9 +704,9 @@ Public Class Form1
     End Sub
 
     Private Sub DGV_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellContentClick
-        ' Only the checkbox column is editable, so only a checkbox click gets here dirty.
-        ' CommitEdit makes Value hold the new state before it is read.
-        If DGV.IsCurrentCellDirty Then
+        ' Only a click on the checkbox column acts. CommitEdit makes Value hold the new state
+        ' before it is read; a runtime that has committed the toggle already is left as it is.
+        If e.ColumnIndex = 2 Then
             DGV.CommitEdit(DataGridViewDataErrorContexts.Commit)
             Dim row As DataGridViewRow = DGV.Rows(e.RowIndex)
             Dim DesName As String = row.Cells(0).Value
@@ -717,7 +718,7 @@ Public Class Form1
                 ' from the kneeboard folder or the row's subfolder.
                 If row.Cells(2).Value Then
                     Dim a = TakeScreenShot(TableLayoutPanel1)
-                    a.Save(kneeboardFolder & "\" & DesName & ".png")
+                    a.Save((kneeboardFolder & "\" & DesName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
                 Else
                     System.IO.File.Delete(kneeboardFolder & "\" & DesName & ".png")
                 End If
@@ -872,7 +873,7 @@ Public Class Form1
                 shiftName = row.Cells(1).Value & "\" & row.Cells(0).Value
             End If
             Dim a = TakeScreenShot(TableLayoutPanel1)
-            a.Save(kneeboardFolder & "\" & shiftName & ".png")
+            a.Save((kneeboardFolder & "\" & shiftName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
         Else
             If fname = "All Aircraft (Default)" Then
                 row.Cells(1).Value = ""
@@ -977,7 +978,7 @@ Public Class Form1
             RTB(1).SaveFile(filestore_Folder & "\" & newKBName & "_2.rtf")
             firstTime = True
             With DGV.SelectedRows(0)
-                If .Cells(2).Value = 1 Then
+                If .Cells(2).Value Then
                     Dim DelLoc As String
                     If .Cells(1).Value > "" Then
                         DelLoc = kneeboardFolder & "\" & .Cells(1).Value & "\"
@@ -1060,7 +1061,7 @@ Public Class Form1
                     Else
                         currentRow(2) = "0"
                     End If
-                    DGV.Rows.Add(currentRow(0), currentRow(1), currentRow(2), currentRow(3), currentRow(4))
+                    DGV.Rows.Add(currentRow(0), currentRow(1), currentRow(2) = "1", currentRow(3), currentRow(4))
                 Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
                     MyMBox("Error reading panelindex - file probably corrupt", MsgBoxStyle.ApplicationModal, "Terminating Program")
                     End
@@ -1122,7 +1123,7 @@ Public Class Form1
                     DesName = .Cells(1).Value & "\" & .Cells(0).Value
                 End If
                 Dim a = TakeScreenShot(TableLayoutPanel1)
-                a.Save(kneeboardFolder & "\" & DesName & ".png")
+                a.Save((kneeboardFolder & "\" & DesName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
             End If
         End With
         WriteAllPAnelIndex()
