@@ -13,6 +13,7 @@ Public Module UI
     Private ReadOnly answers As New Queue(Of Action(Of Form))
     Private child As Boolean
     Private answered As Form
+    Private answerFailure As Exception
 
     Public Function Main(args As String()) As Integer
         child = True
@@ -30,6 +31,7 @@ Public Module UI
             Sub()
                 Try
                     answers.Clear()
+                    answerFailure = Nothing
                     Messages.Clear()
                     If fresh Then
                         If Directory.Exists(Files) Then Directory.Delete(Files, True)
@@ -45,6 +47,7 @@ Public Module UI
                             f.Show()
                             Application.DoEvents()
                             body(f)
+                            If answerFailure IsNot Nothing Then Throw answerFailure
                             Assert.Empty(answers)
                         End Using
                     End Using
@@ -79,7 +82,16 @@ Public Module UI
         AddHandler f.VisibleChanged, AddressOf Hidden
         ' The answer runs from the dialog's own loop, so that a dialog it opens is answered too.
         Dim act = answers.Dequeue()
-        f.BeginInvoke(Sub() act(f))
+        f.BeginInvoke(Sub()
+                          Try
+                              act(f)
+                          Catch ex As Exception
+                              ' A failed answer closes its dialog, so that the test ends and reports it.
+                              answerFailure = ex
+                              answers.Clear()
+                              f.Close()
+                          End Try
+                      End Sub)
     End Sub
 
     Private Sub Hidden(sender As Object, e As EventArgs)
@@ -156,6 +168,15 @@ Public Module UI
         Assert.True(p.WaitForExit(60000))
         Assert.Equal(0, p.ExitCode)
         Return out
+    End Function
+    ''' <summary>
+    ''' The image this process put on the clipboard. Mono's clipboard hands no image back to its
+    ''' own process, so it is read from Mono's X11 clipboard store.
+    ''' </summary>
+    Public Function ClipboardImage() As Image
+        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim store = x11.GetField("Clipboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Return DirectCast(store.GetType.GetField("image_source", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(store), Image)
     End Function
     Public Function Lines(file As String) As String()
         Return IO.File.ReadAllLines(Path.Combine(Files, file))
