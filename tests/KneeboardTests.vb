@@ -3,11 +3,6 @@ Imports KBQuick
 Imports KBQuick.Tests.UI
 
 Public Class KneeboardTests
-    Private Shared Sub NewKneeboard(f As Form1, name As String)
-        Answer(UI.Name(name))
-        f.MenuNew.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub FirstRunTakesAFolderNamedKneeboardAndWritesSettings()
         Run(Sub(f)

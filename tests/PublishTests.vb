@@ -4,8 +4,7 @@ Imports KBQuick.Tests.UI
 
 Public Class PublishTests
     Private Shared Sub NewPublished(f As Form1, name As String)
-        Answer(UI.Name(name))
-        f.MenuNew.PerformClick()
+        NewKneeboard(f, name)
         ClickCell(f, 2, f.DGV.SelectedRows(0).Index)
     End Sub
 
@@ -41,8 +40,7 @@ Public Class PublishTests
     <Fact>
     Public Sub CopyWritesTheBoxesUnderTheNewName()
         Run(Sub(f)
-                Answer(UI.Name("Alpha"))
-                f.MenuNew.PerformClick()
+                NewKneeboard(f, "Alpha")
                 Box(f, 0).SelectedText = "copy me"
                 Answer(AddressOf Yes, UI.Name("Bravo"))
                 f.DGVCopy.PerformClick()
@@ -91,8 +89,7 @@ Public Class PublishTests
     <Fact>
     Public Sub SnipperPutsTheCaptureOnTheClipboardScaledByItsOption()
         Run(Sub(f)
-                Answer(UI.Name("Alpha"))
-                f.MenuNew.PerformClick()
+                NewKneeboard(f, "Alpha")
                 Dim sizes As New List(Of Size)
                 Dim expected As New List(Of Size)
                 Answer(Sub(d)
@@ -126,8 +123,7 @@ Public Class PublishTests
         Dim png = Path.Combine(Home, "page.png")
         Call New Bitmap(50, 40).Save(png)
         Run(Sub(f)
-                Answer(UI.Name("Alpha"))
-                f.MenuNew.PerformClick()
+                NewKneeboard(f, "Alpha")
                 f.Menu2Cols.PerformClick()
                 Answer(AddressOf Ok)
                 f.MenuImport.PerformClick()

@@ -133,6 +133,10 @@ Public Module UI
                    If KBQuick.newKBName = "" Then answered = Nothing
                End Sub
     End Function
+    Public Sub NewKneeboard(f As KBQuick.Form1, kneeboardName As String)
+        Answer(Name(kneeboardName))
+        f.MenuNew.PerformClick()
+    End Sub
     ''' <summary>Opens the folder path under Personal in the folder dialog and takes it.</summary>
     Public Function Folder(ParamArray names() As String) As Action(Of Form)
         Return Sub(f)
