@@ -704,9 +704,9 @@ Public Class Form1
     End Sub
 
     Private Sub DGV_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellContentClick
-        ' Only a click on the checkbox column acts. CommitEdit makes Value hold the new state
+        ' Only a click on a checkbox cell (not its header) acts. CommitEdit makes Value hold the new state
         ' before it is read; a runtime that has committed the toggle already is left as it is.
-        If e.ColumnIndex = 2 Then
+        If e.ColumnIndex = 2 And e.RowIndex >= 0 Then
             DGV.CommitEdit(DataGridViewDataErrorContexts.Commit)
             Dim row As DataGridViewRow = DGV.Rows(e.RowIndex)
             Dim DesName As String = row.Cells(0).Value
