@@ -26,7 +26,7 @@ Public Class NewFileDialog
             problem = "Please enter a name"
         ElseIf name.IndexOfAny(unusableChars) >= 0 Then
             problem = "A name may not contain any of these characters:  \ / : * ? "" < > | ,"
-        ElseIf namearray IsNot Nothing AndAlso namearray.Any(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)) Then
+        ElseIf namearray.Any(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)) Then
             problem = "A kneeboard named " & name & " already exists"
         End If
         If problem <> "" Then
