@@ -190,6 +190,9 @@ Public Class Form1
                     DGV.FirstDisplayedScrollingRowIndex = row.Index
                     ThisRow = row.index
                     newRow = True
+                    ' The new row becomes the current one, so that leaving it raises RowLeave and
+                    ' RowEnter, which offer to save its edits.
+                    DGV.CurrentCell = row.cells(0)
                     Exit For
                 End If
             Next
@@ -913,6 +916,8 @@ Public Class Form1
                     DGV.FirstDisplayedScrollingRowIndex = row.Index
                     ThisRow = row.index
                     newRow = True
+                    ' As in MenuNew_Click, the new row becomes the current one.
+                    DGV.CurrentCell = row.cells(0)
                     Exit For
                 End If
             Next

@@ -84,8 +84,8 @@ Public Class KneeboardTests
                 f.Menu2Cols.PerformClick()
                 f.MenuNight.PerformClick()
                 f.MenuSave.PerformClick()
+                ' The new row is typed into at once, with no click on it.
                 NewKneeboard(f, "Bravo")
-                ClickCell(f, 0, 1)
                 Assert.False(f.Menu2Cols.Checked)
                 Box(f, 0).SelectedText = "bravo text"
                 Answer(AddressOf Yes)
@@ -102,6 +102,12 @@ Public Class KneeboardTests
                 Assert.Equal("bravo text", Box(f, 0).Text.Trim)
                 Assert.False(f.Menu2Cols.Checked)
                 Assert.Equal(Color.White, Box(f, 0).BackColor)
+                Answer(UI.Name("Charlie"))
+                f.DGVCopy.PerformClick()
+                Box(f, 0).SelectedText = "charlie"
+                Answer(AddressOf Yes)
+                ClickCell(f, 0, 1)
+                Assert.Contains("charlie", File.ReadAllText(Path.Combine(Files, "Charlie_1.rtf")))
             End Sub)
     End Sub
 
