@@ -1162,7 +1162,11 @@ Public Class Form1
             saveRTB = RTB(RTX).Rtf
             If Not Me.TopMost Then Me.WindowState = FormWindowState.Normal
             If snipOption = "Fit Kneeboard" Then
-                RTB(RTX).SelectedRtf = ""
+                ' Mono's box can throw on an empty SelectedRtf; the text is cleared below all the same.
+                Try
+                    RTB(RTX).SelectedRtf = ""
+                Catch ex As Exception
+                End Try
                 RTB(RTX).Text = ""
 
                 Dim myFormat = DataFormats.GetFormat(DataFormats.Bitmap)

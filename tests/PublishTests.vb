@@ -90,6 +90,12 @@ Public Class PublishTests
     Public Sub SnipperPutsTheCaptureOnTheClipboardScaledByItsOption()
         Run(Sub(f)
                 NewKneeboard(f, "Alpha")
+                Box(f, 0).SelectedText = "old"
+                f.MenuSave.PerformClick()
+                NewKneeboard(f, "Bravo")
+                ClickCell(f, 0, 0)
+                ' A click below the loaded text puts the caret at its end.
+                Mouse(Box(f, 0), "OnMouseDown", 5, 100)
                 Dim sizes As New List(Of Size)
                 Dim expected As New List(Of Size)
                 Answer(Sub(d)
@@ -99,9 +105,9 @@ Public Class PublishTests
                                Assert.Equal(opt, s.MenuOptions.Text)
                                s.MenuSnip.PerformClick()
                                sizes.Add(ClipboardImage.Size)
-                               ' Mono's box refuses the empty SelectedRtf with which the timer clears
-                               ' it for "Fit Kneeboard", so the timer is let take the Normal snip only.
-                               If opt = "Normal" Then WaitFor(Function() Not snipCaptured)
+                               WaitFor(Function() Not snipCaptured)
+                               ' "Fit Kneeboard" clears the box that the row's files had filled.
+                               If opt = "Fit Kneeboard" Then Assert.Equal("", Box(f, 0).Text)
                                s.MenuOptions.PerformClick()
                            Next
                            expected.AddRange({s.Pic1.Size, F1PanelSize, New Size(F1PanelSize.Width, s.Pic1.Height)})
@@ -115,6 +121,8 @@ Public Class PublishTests
                 f.MenuSnipper.PerformClick()
                 Assert.Equal(New Size(Box(f, 0).Width - 3, Box(f, 0).Height - 3), F1PanelSize)
                 Assert.Equal(expected, sizes)
+                Assert.Equal("old", Box(f, 0).Text.Trim)
+                Assert.True(f.Visible)
             End Sub)
     End Sub
 
