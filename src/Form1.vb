@@ -257,6 +257,9 @@ Public Class Form1
             System.IO.File.Delete(filestore_Folder & "\" & row.Cells(0).Value & "_1.rtf")
             System.IO.File.Delete(filestore_Folder & "\" & row.Cells(0).Value & "_2.rtf")
             Dim deletedRow As Integer = row.Index
+            ' Unsaved edits go with the deleted kneeboard, so the row entered next offers no save.
+            RTB(0).Modified = False
+            RTB(1).Modified = False
             DGV.Rows.RemoveAt(row.Index)
             WriteAllPAnelIndex()
             If DGV.Rows.Count = 0 Then
@@ -551,7 +554,7 @@ Public Class Form1
 
     Private Sub CMFontDecrease_Click(sender As Object, e As EventArgs) Handles CMFontDecrease.Click
         ' A font shrinks only while it is above 8 points, so 9 stops at 8.
-        If RTB(RTX).SelectionFont.Size > 8 Then
+        If RTB(RTX).SelectionFont IsNot Nothing AndAlso RTB(RTX).SelectionFont.Size > 8 Then
             RTB(RTX).SelectionFont = New Font(RTB(RTX).SelectionFont.FontFamily, RTB(RTX).SelectionFont.Size - 1)
         End If
     End Sub
@@ -738,7 +741,7 @@ Public Class Form1
     ''' </summary>
     Private Sub DGV_CellMouseDown(sender As Object, e As DataGridViewCellMouseEventArgs) Handles DGV.CellMouseDown
         If e.Button = MouseButtons.Right Then
-            If e.RowIndex = DGV.CurrentRow.Index Then
+            If DGV.CurrentRow IsNot Nothing AndAlso e.RowIndex = DGV.CurrentRow.Index Then
                 DGVCMOpen = True
             End If
         End If
@@ -888,6 +891,7 @@ Public Class Form1
     End Sub
 
     Private Sub DGVCopy_Click(sender As Object, e As EventArgs) Handles DGVCopy.Click
+        If DGV.SelectedRows.Count = 0 Then Exit Sub
         If RTB(0).Modified Or RTB(1).Modified Then
             If Not MyMBox("Content of kneeboard has changed, ok to discard and continue?", vbYesNo, "Copy Kneeboard") Then
                 Return

@@ -41,12 +41,18 @@ Public Class PublishTests
     Public Sub CopyWritesTheBoxesUnderTheNewName()
         Run(Sub(f)
                 NewKneeboard(f, "Alpha")
+                ' With no row selected, Copy does nothing; the name goes to the copy made once one is.
+                f.DGV.ClearSelection()
+                Answer(UI.Name("Charlie"))
+                f.DGVCopy.PerformClick()
+                f.DGV.Rows(0).Selected = True
+                f.DGVCopy.PerformClick()
                 Box(f, 0).SelectedText = "copy me"
                 Answer(AddressOf Yes, UI.Name("Bravo"))
                 f.DGVCopy.PerformClick()
                 Assert.Contains("copy me", File.ReadAllText(Path.Combine(Files, "Bravo_1.rtf")))
                 Assert.True(File.Exists(Path.Combine(Files, "Bravo_2.rtf")))
-                Assert.Equal({"Alpha,,0,1,d", "Bravo,,0,1,d"}, Lines("panelindex.kbx"))
+                Assert.Equal({"Alpha,,0,1,d", "Charlie,,0,1,d", "Bravo,,0,1,d"}, Lines("panelindex.kbx"))
             End Sub)
     End Sub
 
