@@ -377,9 +377,9 @@ Public Class Form1
             Else
                 MyMBox("You must select a folder named 'kneeboard'", MsgBoxStyle.ApplicationModal, "Folder not changed")
             End If
-            If MenuTopmost.Checked Then
-                Me.TopMost = True
-            End If
+        End If
+        If MenuTopmost.Checked Then
+            Me.TopMost = True
         End If
     End Sub
 
@@ -429,6 +429,7 @@ Public Class Form1
                     ' The image is scaled to the box size and passed through the clipboard,
                     ' replacing its contents.
                     Clipboard.SetImage(New Bitmap(img, F1PanelSize))
+                    img.Dispose()
                     ' Formatting and text are cleared first, so the image replaces the whole box.
                     RTB(0).SelectedRtf = ""
                     RTB(0).Text = ""
@@ -725,6 +726,7 @@ Public Class Form1
                 If row.Cells(2).Value Then
                     Dim a = TakeScreenShot(TableLayoutPanel1)
                     a.Save((kneeboardFolder & "\" & DesName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
+                    a.Dispose()
                 Else
                     System.IO.File.Delete(kneeboardFolder & "\" & DesName & ".png")
                 End If
@@ -880,6 +882,7 @@ Public Class Form1
             End If
             Dim a = TakeScreenShot(TableLayoutPanel1)
             a.Save((kneeboardFolder & "\" & shiftName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
+            a.Dispose()
         Else
             If fname = "All Aircraft (Default)" Then
                 row.Cells(1).Value = ""
@@ -1133,6 +1136,7 @@ Public Class Form1
                 End If
                 Dim a = TakeScreenShot(TableLayoutPanel1)
                 a.Save((kneeboardFolder & "\" & DesName & ".png").Replace("\"c, Path.DirectorySeparatorChar))
+                a.Dispose()
             End If
         End With
         WriteAllPAnelIndex()

@@ -16,15 +16,16 @@ Public Class Snipper
     Private Sub MenuSnip_Click(sender As Object, e As EventArgs) Handles MenuSnip.Click
         Clipboard.Clear()
         ' Cases must match the MenuOptions labels exactly; any other value copies nothing.
+        Dim shot = TakeScreenShot(Pic1)
         Select Case Globalvars.snipOption
             Case "Normal"
                 Clipboard.SetDataObject(
                     New Bitmap(
-                        TakeScreenShot(Pic1)))
+                        shot))
             Case "Fit Kneeboard"
                 Clipboard.SetDataObject(
                     New Bitmap(
-                        TakeScreenShot(Pic1), Globalvars.F1PanelSize))
+                        shot, Globalvars.F1PanelSize))
             Case "Fit Horizontal"
                 ' Width goes to the panel width and height stays, so a 300x400 capture becomes
                 ' 600x400 on a 600-wide panel.
@@ -33,8 +34,9 @@ Public Class Snipper
                     Pic1.Height)
                 Clipboard.SetDataObject(
                     New Bitmap(
-                        TakeScreenShot(Pic1), newSize))
+                        shot, newSize))
         End Select
+        shot.Dispose()
         Globalvars.snipCaptured = True
         Me.MenuUndo.Visible = True
     End Sub
