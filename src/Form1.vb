@@ -85,7 +85,7 @@ Public Class Form1
             End Try
         End If
         If System.IO.File.Exists(filestore_Folder & "\settings.kbs") Then
-            ReadSettinga()
+            ReadSettings()
             RTB(0).Font = New Font(settingFontname, settingFontSize)
             RTB(1).Font = New Font(settingFontname, settingFontSize)
             ' The height comes from the stored ratio; for example, width 913 and ratio 0.95 give
@@ -196,7 +196,7 @@ Public Class Form1
                     Exit For
                 End If
             Next
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
             NoAdd = True
             RTB(0).Clear()
             RTB(1).Clear()
@@ -261,7 +261,7 @@ Public Class Form1
             RTB(0).Modified = False
             RTB(1).Modified = False
             DGV.Rows.RemoveAt(row.Index)
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
             If DGV.Rows.Count = 0 Then
                 MenuNight.Enabled = False
                 Menu2Cols.Enabled = False
@@ -369,7 +369,7 @@ Public Class Form1
                     Next
                     kneeboardFolder = FolderBrowserDialog1.SelectedPath
                     WriteSettings()
-                    WriteAllPAnelIndex()
+                    WriteAllPanelIndex()
                     ' End stops at once, so the Closing prompt about unsaved edits never runs.
                     MyMBox("Kneeboard folder reset to: " & FolderBrowserDialog1.SelectedPath & vbCrLf & vbCrLf & "Program Terminating", MsgBoxStyle.ApplicationModal, "Kneeboard Folder")
                     End
@@ -730,7 +730,7 @@ Public Class Form1
                 Else
                     System.IO.File.Delete(kneeboardFolder & "\" & DesName & ".png")
                 End If
-                WriteAllPAnelIndex()
+                WriteAllPanelIndex()
             Catch ex As Exception
                 MyMBox("problem writing/deleting kneeboard image, I don't know what's going on here, are you perhaps editing the kneeboard image ???. Suggest you close the app, check and restart it, it should resolve. If not, hit me up on the DCS forums", MsgBoxStyle.ApplicationModal, "WTF")
             End Try
@@ -875,7 +875,7 @@ Public Class Form1
             Else
                 row.Cells(1).Value = fname
             End If
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
             Dim shiftName As String = row.Cells(0).Value
             If row.Cells(1).Value > "" Then
                 shiftName = row.Cells(1).Value & "\" & row.Cells(0).Value
@@ -889,7 +889,7 @@ Public Class Form1
             Else
                 row.Cells(1).Value = fname
             End If
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
         End If
     End Sub
 
@@ -914,9 +914,9 @@ Public Class Form1
             firstTime = True
             ' The copy takes its layout flags from the selected row. Its .rtf files are written
             ' from the boxes as they are now, so unsaved edits go into the copy.
-            Dim optName As String = DGV.SelectedRows(0).Cells(3).Value
-            Dim opTnightDay As String = DGV.SelectedRows(0).Cells(4).Value
-            DGV.Rows.Add(newKBName, "", "0", optName, opTnightDay)
+            Dim optCols As String = DGV.SelectedRows(0).Cells(3).Value
+            Dim optNight As String = DGV.SelectedRows(0).Cells(4).Value
+            DGV.Rows.Add(newKBName, "", "0", optCols, optNight)
             For Each row In DGV.Rows
                 If row.cells(0).value = newKBName Then
                     row.selected = True
@@ -928,10 +928,10 @@ Public Class Form1
                     Exit For
                 End If
             Next
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
             RTB(0).SaveFile(filestore_Folder & "\" & newKBName & "_1.rtf")
             RTB(1).SaveFile(filestore_Folder & "\" & newKBName & "_2.rtf")
-            If optName = 2 Then
+            If optCols = 2 Then
                 Menu2Cols.Checked = True
                 TableLayoutPanel1.SetColumnSpan(RTB(0), 1)
                 RTB(1).Parent = TableLayoutPanel1
@@ -940,7 +940,7 @@ Public Class Form1
                 TableLayoutPanel1.SetColumnSpan(RTB(0), 2)
                 RTB(1).Parent = Nothing
             End If
-            If opTnightDay = "n" Then
+            If optNight = "n" Then
                 MenuNight.Checked = True
                 RTB(0).BackColor = Color.Black
                 RTB(0).ForeColor = Color.White
@@ -1002,7 +1002,7 @@ Public Class Form1
                 End If
                 .Cells(0).Value = newKBName
             End With
-            WriteAllPAnelIndex()
+            WriteAllPanelIndex()
             firstTime = False
         End If
         passFilename = ""
@@ -1037,7 +1037,7 @@ Public Class Form1
     ''' <summary>
     ''' This reads the same five lines by position; a file with fewer than five lines throws here.
     ''' </summary>
-    Public Sub ReadSettinga()
+    Public Sub ReadSettings()
         fileSettings.Initialize()
         fileSettings = System.IO.File.ReadAllLines(filestore_Folder & "\settings.kbs")
         kneeboardFolder = fileSettings(0)
@@ -1080,13 +1080,13 @@ Public Class Form1
                 End Try
             End While
         End Using
-        WriteAllPAnelIndex()
+        WriteAllPanelIndex()
     End Sub
     ''' <summary>
     ''' Only one backup is kept. The previous index survives as panelindexold.kbx even if the new
     ''' write fails partway.
     ''' </summary>
-    Public Sub WriteAllPAnelIndex()
+    Public Sub WriteAllPanelIndex()
         'backup panelindex
         If System.IO.File.Exists(filestore_Folder & "\panelindexold.kbx") Then
             System.IO.File.Delete(filestore_Folder & "\panelindexold.kbx")
@@ -1108,11 +1108,11 @@ Public Class Form1
     ''' row being left. Layout and night flags come from the menus as they are now.
     ''' </summary>
     Public Sub SaveKneeboard(ix As Integer)
-        Dim optName As String
+        Dim optCols As String
         If Menu2Cols.Checked Then
-            optName = "2"
+            optCols = "2"
         Else
-            optName = "1"
+            optCols = "1"
         End If
         Dim optNight As String
         If MenuNight.Checked Then
@@ -1121,7 +1121,7 @@ Public Class Form1
             optNight = "d"
         End If
         With DGV.Rows(ix)
-            .Cells(3).Value = optName
+            .Cells(3).Value = optCols
             .Cells(4).Value = optNight
             RTB(0).SaveFile(filestore_Folder & "\" & .Cells(0).Value & "_1.rtf")
             RTB(1).SaveFile(filestore_Folder & "\" & .Cells(0).Value & "_2.rtf")
@@ -1139,7 +1139,7 @@ Public Class Form1
                 a.Dispose()
             End If
         End With
-        WriteAllPAnelIndex()
+        WriteAllPanelIndex()
     End Sub
 
     ''' <summary>
