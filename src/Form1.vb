@@ -243,7 +243,6 @@ Public Class Form1
     Private Sub MenuDelete_Click(sender As Object, e As EventArgs) Handles MenuDelete.Click
         If DGV.SelectedRows.Count = 0 Then Exit Sub
         Dim row As DataGridViewRow = DGV.SelectedRows(0)
-        Dim del = "Delete Kneeboard: " & row.Cells(0).Value
         If MyMBox("Delete " & row.Cells(0).Value & " ?", MsgBoxStyle.OkCancel, "Confirm Delete") Then
             Dim delImage As String
             If row.Cells(1).Value > "" Then
@@ -256,7 +255,6 @@ Public Class Form1
             End If
             System.IO.File.Delete(filestore_Folder & "\" & row.Cells(0).Value & "_1.rtf")
             System.IO.File.Delete(filestore_Folder & "\" & row.Cells(0).Value & "_2.rtf")
-            Dim deletedRow As Integer = row.Index
             ' Unsaved edits go with the deleted kneeboard, so the row entered next offers no save.
             RTB(0).Modified = False
             RTB(1).Modified = False
@@ -1042,7 +1040,7 @@ Public Class Form1
         fileSettings = System.IO.File.ReadAllLines(filestore_Folder & "\settings.kbs")
         kneeboardFolder = fileSettings(0)
         settingFontname = fileSettings(1)
-        settingFontSize = CStr(fileSettings(2))
+        settingFontSize = fileSettings(2)
         settingdefaultratio = fileSettings(3)
         settingaspectratio = fileSettings(4)
     End Sub

@@ -19,22 +19,14 @@ Public Class Snipper
         Dim shot = TakeScreenShot(Pic1)
         Select Case Globalvars.snipOption
             Case "Normal"
-                Clipboard.SetDataObject(
-                    New Bitmap(
-                        shot))
+                Clipboard.SetDataObject(New Bitmap(shot))
             Case "Fit Kneeboard"
-                Clipboard.SetDataObject(
-                    New Bitmap(
-                        shot, Globalvars.F1PanelSize))
+                Clipboard.SetDataObject(New Bitmap(shot, Globalvars.F1PanelSize))
             Case "Fit Horizontal"
                 ' Width goes to the panel width and height stays, so a 300x400 capture becomes
                 ' 600x400 on a 600-wide panel.
-                Dim newSize As New Size(
-                    Globalvars.F1PanelSize.Width,
-                    Pic1.Height)
-                Clipboard.SetDataObject(
-                    New Bitmap(
-                        shot, newSize))
+                Dim newSize As New Size(Globalvars.F1PanelSize.Width, Pic1.Height)
+                Clipboard.SetDataObject(New Bitmap(shot, newSize))
         End Select
         shot.Dispose()
         Globalvars.snipCaptured = True
@@ -59,7 +51,7 @@ Public Class Snipper
     End Sub
     Private Sub MenuARatio_Click(sender As Object, e As EventArgs) Handles MenuARatio.Click
         ' Keeps the current height: with currSize 461x625 and height 500, width becomes 369.
-        Dim AspectWidth As Double = currSize.Width() / currSize.Height()
+        Dim AspectWidth As Double = currSize.Width / currSize.Height
         Dim resizedSize = New Size(CInt(Me.ClientSize.Height * AspectWidth), Me.ClientSize.Height)
         Me.ClientSize = resizedSize
     End Sub
